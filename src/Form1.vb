@@ -17,7 +17,7 @@ Public Class Form1
             Debug.Print("location of \  " & InStrRev(txtPath.Text, "\"))
             ' A trailing "\" is removed, as with a drive root like "D:\", so that every later
             ' txtPath.Text & "\" yields exactly one separator.
-            If InStrRev(txtPath.Text, "\") = Len(txtPath.Text) Then txtPath.Text = Mid(txtPath.Text, 1, Len(txtPath.Text) - 1)
+            If InStrRev(txtPath.Text, IO.Path.DirectorySeparatorChar) = Len(txtPath.Text) Then txtPath.Text = Mid(txtPath.Text, 1, Len(txtPath.Text) - 1)
 
             lblCueCount.Text = ""
             lblCueStruct.Text = ""
@@ -29,24 +29,24 @@ Public Class Form1
         Debug.Print("chkMoveFiles checked. cmbMoveFiles.index = " & cmbMoveFiles.SelectedIndex)
         Select Case cmbMoveFiles.SelectedIndex
             Case 0  'cues/bins are in folders. Move everything to root folders
-                If folderpath = txtPath.Text & "\" Then
+                If folderpath = txtPath.Text & IO.Path.DirectorySeparatorChar Then
                     txtOutput.AppendText(vbCrLf & Chr(9) & filename & " needs to be moved to folder.")
                     moveCTR = moveCTR + 1
                     If chkFixMoveFiles.Checked Then
-                        Dim movedir As String = folderfile.Replace(".cue", "").Replace(txtPath.Text & "\", "")
-                        If Not My.Computer.FileSystem.DirectoryExists(txtPath.Text & "\" & movedir) Then
-                            My.Computer.FileSystem.CreateDirectory(txtPath.Text & "\" & movedir)
+                        Dim movedir As String = folderfile.Replace(".cue", "").Replace(txtPath.Text & IO.Path.DirectorySeparatorChar, "")
+                        If Not My.Computer.FileSystem.DirectoryExists(txtPath.Text & IO.Path.DirectorySeparatorChar & movedir) Then
+                            My.Computer.FileSystem.CreateDirectory(txtPath.Text & IO.Path.DirectorySeparatorChar & movedir)
                         End If
                         Dim movingfile As String
                         ' Any top-level file whose name starts with the cue's base name is moved.
                         ' For example, base "Foo" takes Foo.cue, Foo (Track 2).bin and also
                         ' Foobar.bin.
-                        For Each movingfile In My.Computer.FileSystem.GetFiles(txtPath.Text & "\", FileIO.SearchOption.SearchTopLevelOnly, movedir & "*.*")
+                        For Each movingfile In My.Computer.FileSystem.GetFiles(txtPath.Text & IO.Path.DirectorySeparatorChar, FileIO.SearchOption.SearchTopLevelOnly, movedir & "*.*")
                             Debug.Print("file - " & movingfile)
                             Debug.Print("Moving to:" & txtPath.Text & "\" & movedir & "\" & movingfile.Replace(txtPath.Text & "\", ""))
                             ' MoveFile does not overwrite here, so an existing file at the
                             ' destination makes it throw.
-                            My.Computer.FileSystem.MoveFile(movingfile, txtPath.Text & "\" & movedir & "\" & movingfile.Replace(txtPath.Text & "\", ""))
+                            My.Computer.FileSystem.MoveFile(movingfile, txtPath.Text & IO.Path.DirectorySeparatorChar & movedir & IO.Path.DirectorySeparatorChar & movingfile.Replace(txtPath.Text & IO.Path.DirectorySeparatorChar, ""))
                         Next
                         txtOutput.AppendText(vbCrLf & Chr(9) & filename & " Was Moved.")
                     End If
@@ -56,7 +56,7 @@ Public Class Form1
             Case 1  'cues/bins be in root. Move all files from folders.
                 Debug.Print("dummy_cues Location: " & InStr(folderpath, "dummy_cues"))
                 ' Placeholders in dummy_cues stay where they are.
-                If folderpath <> txtPath.Text & "\" And InStr(folderpath, "dummy_cues") = 0 Then
+                If folderpath <> txtPath.Text & IO.Path.DirectorySeparatorChar And InStr(folderpath, "dummy_cues") = 0 Then
                     txtOutput.AppendText(vbCrLf & Chr(9) & filename & " needs to be moved to root.")
                     moveCTR = moveCTR + 1
                     If chkFixMoveFiles.Checked Then
@@ -65,9 +65,9 @@ Public Class Form1
                         ' Every file at the top level of the cue's folder moves to the root, not
                         ' only cues and bins. The folder itself is left in place.
                         For Each movingfile In My.Computer.FileSystem.GetFiles(folderpath)
-                            movedir = Split(movingfile, "\")(Split(movingfile, "\").Count - 1)
+                            movedir = Split(movingfile, IO.Path.DirectorySeparatorChar)(Split(movingfile, IO.Path.DirectorySeparatorChar).Count - 1)
                             Debug.Print("moving_filename = " & movedir & "  to:" & txtPath.Text & "\" & movedir)
-                            My.Computer.FileSystem.MoveFile(movingfile, txtPath.Text & "\" & movedir)
+                            My.Computer.FileSystem.MoveFile(movingfile, txtPath.Text & IO.Path.DirectorySeparatorChar & movedir)
                         Next
                         txtOutput.AppendText(vbCrLf & Chr(9) & filename & " Was Moved.")
                     End If
@@ -100,8 +100,8 @@ Public Class Form1
         Dim filecount_subdir As Int32
         Dim dummy_cues_count As Int32
         filecount_subdir = folderfilelist.Count
-        If My.Computer.FileSystem.DirectoryExists(txtPath.Text & "\dummy_cues") Then
-            dummy_cues_count = My.Computer.FileSystem.GetFiles(txtPath.Text & "\dummy_cues", FileIO.SearchOption.SearchAllSubDirectories, "*.cue").Count
+        If My.Computer.FileSystem.DirectoryExists(txtPath.Text & IO.Path.DirectorySeparatorChar & "dummy_cues") Then
+            dummy_cues_count = My.Computer.FileSystem.GetFiles(txtPath.Text & IO.Path.DirectorySeparatorChar & "dummy_cues", FileIO.SearchOption.SearchAllSubDirectories, "*.cue").Count
             ' Placeholder cues are subtracted so they are not counted as folder cues.
             filecount_subdir = filecount_subdir - dummy_cues_count
         End If
@@ -122,7 +122,7 @@ Public Class Form1
 
         For Each foundfile In folderfilelist
             Dim folderfile As String()
-            folderfile = Split(foundfile, "\")
+            folderfile = Split(foundfile, IO.Path.DirectorySeparatorChar)
             Dim filename As String
             filename = folderfile(folderfile.Count - 1)
             Debug.Print("filename = " & filename)
@@ -137,13 +137,13 @@ Public Class Form1
 
             ' Folder checks run for cues in subfolders outside dummy_cues, and the root check runs
             ' for root cues. Placeholder cues get neither.
-            If Not folderpath = txtPath.Text & "\" And InStr(folderpath, "dummy_cues") = 0 Then
+            If Not folderpath = txtPath.Text & IO.Path.DirectorySeparatorChar And InStr(folderpath, "dummy_cues") = 0 Then
                 'Errors within folders
                 If chkBinNames.Checked Then check_bin_names(filename, folderpath)
                 If chkCueNames.Checked Then check_cue_names(filename, folderpath)
                 If chkCueReferenceFolderBins.Checked Then open_file_check_bins_are_in_folder(filename, folderpath)   'Makes sure bins referenced in cue are in the same folder
 
-            ElseIf folderpath = txtPath.Text & "\" Then
+            ElseIf folderpath = txtPath.Text & IO.Path.DirectorySeparatorChar Then
                 'Errors of root bins
                 If chkBinsExist.Checked Then open_file_check_bins_exist(filename, folderpath)   'Only for root cues. Does not like weird naming scenarios
             End If
@@ -182,11 +182,11 @@ Public Class Form1
                             bin_name = Trim(line_input.Replace("BINARY", "").Replace("FILE", "").Replace(Chr(34), ""))
 
                             Dim filename As String
-                            filename = Split(foundfile, "\")(Split(foundfile, "\").Count - 1)
+                            filename = Split(foundfile, IO.Path.DirectorySeparatorChar)(Split(foundfile, IO.Path.DirectorySeparatorChar).Count - 1)
                             ' Turns "C:\Games\Foo\Foo.cue" into "Foo\", so entries read
                             ' "Foo\Foo.bin" and compare directly with the root-relative bin paths
                             ' built below.
-                            folder_path = foundfile.Replace(txtPath.Text & "\", "").Replace(filename, "")
+                            folder_path = foundfile.Replace(txtPath.Text & IO.Path.DirectorySeparatorChar, "").Replace(filename, "")
                             Debug.Print("test: " & folder_path & bin_name)
                             referenced_bin_list.Add(folder_path & bin_name)
                         End If
@@ -217,7 +217,7 @@ Public Class Form1
         sfn = ""
         referenced_bin_list.Add("3n test\3n test.bin")
         For Each foundfile In bincount
-            sfn = foundfile.Replace(txtPath.Text & "\", "")
+            sfn = foundfile.Replace(txtPath.Text & IO.Path.DirectorySeparatorChar, "")
             Debug.Print("short:" & sfn)
 
             ' The match is exact and case-sensitive, so a reference that differs from the file
@@ -238,15 +238,15 @@ Public Class Form1
 
         ' Earlier placeholders are deleted permanently, skipping the recycle bin. Only files at
         ' the top level of dummy_cues are removed.
-        If My.Computer.FileSystem.DirectoryExists(txtPath.Text & "\dummy_cues") Then
+        If My.Computer.FileSystem.DirectoryExists(txtPath.Text & IO.Path.DirectorySeparatorChar & "dummy_cues") Then
             'empty directory
             Dim movingfile As String
-            For Each movingfile In My.Computer.FileSystem.GetFiles(txtPath.Text & "\dummy_cues")
+            For Each movingfile In My.Computer.FileSystem.GetFiles(txtPath.Text & IO.Path.DirectorySeparatorChar & "dummy_cues")
                 Debug.Print("file - " & movingfile)
                 My.Computer.FileSystem.DeleteFile(movingfile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
             Next
         Else
-            My.Computer.FileSystem.CreateDirectory(txtPath.Text & "\dummy_cues")
+            My.Computer.FileSystem.CreateDirectory(txtPath.Text & IO.Path.DirectorySeparatorChar & "dummy_cues")
         End If
 
 
@@ -255,7 +255,7 @@ Public Class Form1
             Dim folderfilebits As String() = Nothing
             Dim folderpath As String = ""
 
-            folderfilebits = Split(foundfile, "\")
+            folderfilebits = Split(foundfile, IO.Path.DirectorySeparatorChar)
             folderfile = folderfilebits(folderfilebits.Count - 1)
             Debug.Print("filename = " & folderfile)
             folderpath = Mid(foundfile, 1, Len(foundfile) - Len(folderfile))
@@ -263,14 +263,14 @@ Public Class Form1
             Debug.Print(InStr(folderpath, "dummy_cues"))
             ' Only cues in subfolders get a placeholder. Root cues and existing placeholders are
             ' skipped.
-            If folderpath <> txtPath.Text & "\" And InStr(folderpath, "dummy_cues") = 0 Then
+            If folderpath <> txtPath.Text & IO.Path.DirectorySeparatorChar And InStr(folderpath, "dummy_cues") = 0 Then
                 cuecounter = cuecounter + 1
 
                 Debug.Print("writing dummy cue  " & txtPath.Text & "\dummy_cues\" & folderfile)
                 ' Each placeholder holds the text "dummy_cue" under the folder cue's own file
                 ' name. Two folders with the same cue name write to one file, but cuecounter
                 ' counts both.
-                My.Computer.FileSystem.WriteAllText(txtPath.Text & "\dummy_cues\" & folderfile, "dummy_cue", False)
+                My.Computer.FileSystem.WriteAllText(txtPath.Text & IO.Path.DirectorySeparatorChar & "dummy_cues" & IO.Path.DirectorySeparatorChar & folderfile, "dummy_cue", False)
 
 
             End If
@@ -284,7 +284,7 @@ Public Class Form1
         Application.DoEvents()
         Dim bad_case As Int32 = 0
         Dim errors As Int32 = 0
-        Dim folderfilebits As String() = Split(cue_folder, "\")
+        Dim folderfilebits As String() = Split(cue_folder, IO.Path.DirectorySeparatorChar)
         ' cue_folder ends with "\", so Split leaves an empty last element and the folder name sits
         ' at Count - 2. For example, "C:\Games\Foo\" gives "Foo".
         Dim short_folder As String = folderfilebits(folderfilebits.Count - 2)
@@ -333,7 +333,7 @@ Public Class Form1
         Application.DoEvents()
         Dim bad_case As Int32 = 0
         Dim errors As Int32 = 0
-        Dim folderfilebits As String() = Split(cue_folder, "\")
+        Dim folderfilebits As String() = Split(cue_folder, IO.Path.DirectorySeparatorChar)
         Dim short_folder As String = folderfilebits(folderfilebits.Count - 2)
         Debug.Print("short folder = " & short_folder)
         If cue_filename <> short_folder & ".cue" Then
@@ -426,17 +426,17 @@ Public Class Form1
         End If
         'Shortfoldername
         Dim shortfoldername As String
-        Dim folderfilebits As String() = Split(foldername, "\")
+        Dim folderfilebits As String() = Split(foldername, IO.Path.DirectorySeparatorChar)
         ' GetDirectories returns paths without a trailing "\", so the folder name is the last
         ' element here, not Count - 2.
         shortfoldername = folderfilebits(folderfilebits.Count - 1)
         Dim mynewcue As System.IO.StreamWriter
-        mynewcue = My.Computer.FileSystem.OpenTextFileWriter(foldername & "\" & shortfoldername & ".cue", False)
+        mynewcue = My.Computer.FileSystem.OpenTextFileWriter(foldername & IO.Path.DirectorySeparatorChar & shortfoldername & ".cue", False)
         For ctr = 0 To cues_in_order.Count - 1
             Debug.Print(cues_in_order.Item(ctr))
             ' The bin name is written without quotes. The readers here strip quotes and the
             ' FILE/BINARY keywords, so they read it back either way.
-            mynewcue.WriteLine("FILE " & cues_in_order.Item(ctr).Replace(foldername & "\", "") & " BINARY")
+            mynewcue.WriteLine("FILE " & cues_in_order.Item(ctr).Replace(foldername & IO.Path.DirectorySeparatorChar, "") & " BINARY")
             If ctr = 0 Then
                 mynewcue.WriteLine("  TRACK 01 MODE2/2352")
                 mynewcue.WriteLine("    Index 1 00: 00:00")
@@ -512,7 +512,7 @@ Public Class Form1
                 bin_ctr = bin_ctr + 1
                 bin_name = Trim(line_input.Replace("BINARY", "").Replace("FILE", "").Replace(Chr(34), ""))
 
-                test_folder_name = cue_folder.Replace(txtPath.Text & "\", "")
+                test_folder_name = cue_folder.Replace(txtPath.Text & IO.Path.DirectorySeparatorChar, "")
                 ' The path is stored relative to the root, like "Foo\Foo (Track 1).bin", to match
                 ' the form used in get_unreferenced_bins.
                 referenced_bin_list.Add(test_folder_name & bin_name)

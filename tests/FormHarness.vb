@@ -1,3 +1,5 @@
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 ''' <summary>
 ''' Shows a real Form1 over a temporary folder of its own and drives it as a user would.
 ''' </summary>

@@ -243,7 +243,7 @@ Public Class Form1
             Dim movingfile As String
             For Each movingfile In My.Computer.FileSystem.GetFiles(txtPath.Text & IO.Path.DirectorySeparatorChar & "dummy_cues")
                 Debug.Print("file - " & movingfile)
-                My.Computer.FileSystem.DeleteFile(movingfile, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.DeletePermanently)
+                My.Computer.FileSystem.DeleteFile(movingfile)
             Next
         Else
             My.Computer.FileSystem.CreateDirectory(txtPath.Text & IO.Path.DirectorySeparatorChar & "dummy_cues")

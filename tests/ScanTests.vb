@@ -165,4 +165,22 @@ Public Class ScanTests
             Next
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Dummy_cues_follow_folder_cues_across_scans()
+        Using ui As New FormHarness()
+            ui.Write("Root.cue", FormHarness.Cue("Root.bin"))
+            ui.Write("Foo/Foo.cue", FormHarness.Cue("Foo.bin"))
+            ui.Write("Bar/Bar.cue", FormHarness.Cue("Bar.bin"))
+            ui.Tick("chkCreateDummyCues")
+
+            Assert.Contains("Dummy Cues Created: 2", ui.Scan())
+            Assert.Equal({"Bar.cue", "Foo.cue"}, ui.Files("dummy_cues"))
+            Assert.Equal("dummy_cue", IO.File.ReadAllText(IO.Path.Combine(ui.Root, "dummy_cues", "Foo.cue")))
+
+            IO.File.Move(IO.Path.Combine(ui.Root, "Foo", "Foo.cue"), IO.Path.Combine(ui.Root, "Foo", "Renamed.cue"))
+            Assert.Contains("Dummy Cues Created: 2", ui.Scan())
+            Assert.Equal({"Bar.cue", "Renamed.cue"}, ui.Files("dummy_cues"))
+        End Using
+    End Sub
 End Class

@@ -128,6 +128,7 @@ Public Class ScanTests
             Assert.Equal({"FILE Game.bin BINARY", "FILE Game (Track 1).bin BINARY"}, lines.Where(Function(l) l.StartsWith("FILE")).ToArray())
             Assert.Contains("Could not find Track 1. cannot write cue.", output)
             Assert.Equal({"Gap (Track 2).bin", "Gap.bin"}, ui.Files("Gap"))
+            Assert.DoesNotContain("Other", output)
         End Using
     End Sub
 

@@ -23,7 +23,7 @@ Public Class Form1
             lblCueStruct.Text = ""
         End If
     End Sub
-    Sub move_files(ByVal folderpath As String, ByVal filename As String, ByVal folderfile As String)
+    Sub move_files(ByRef folderpath As String, ByVal filename As String, ByVal folderfile As String)
         Dim moveCTR As Int32
         moveCTR = 0
         Debug.Print("chkMoveFiles checked. cmbMoveFiles.index = " & cmbMoveFiles.SelectedIndex)
@@ -38,10 +38,10 @@ Public Class Form1
                             My.Computer.FileSystem.CreateDirectory(txtPath.Text & IO.Path.DirectorySeparatorChar & movedir)
                         End If
                         Dim movingfile As String
-                        ' Any top-level file whose name starts with the cue's base name is moved.
-                        ' For example, base "Foo" takes Foo.cue, Foo (Track 2).bin and also
+                        ' The top-level files named after the cue's base name are moved. For
+                        ' example, base "Foo" takes Foo.cue, Foo.bin and Foo (Track 2).bin, but not
                         ' Foobar.bin.
-                        For Each movingfile In My.Computer.FileSystem.GetFiles(txtPath.Text & IO.Path.DirectorySeparatorChar, FileIO.SearchOption.SearchTopLevelOnly, movedir & "*.*")
+                        For Each movingfile In My.Computer.FileSystem.GetFiles(txtPath.Text & IO.Path.DirectorySeparatorChar, FileIO.SearchOption.SearchTopLevelOnly, movedir & ".*", movedir & " (Track *")
                             Debug.Print("file - " & movingfile)
                             Debug.Print("Moving to:" & txtPath.Text & "\" & movedir & "\" & movingfile.Replace(txtPath.Text & "\", ""))
                             ' MoveFile does not overwrite here, so an existing file at the
@@ -49,6 +49,7 @@ Public Class Form1
                             My.Computer.FileSystem.MoveFile(movingfile, txtPath.Text & IO.Path.DirectorySeparatorChar & movedir & IO.Path.DirectorySeparatorChar & movingfile.Replace(txtPath.Text & IO.Path.DirectorySeparatorChar, ""))
                         Next
                         txtOutput.AppendText(vbCrLf & Chr(9) & filename & " Was Moved.")
+                        folderpath = txtPath.Text & IO.Path.DirectorySeparatorChar & movedir & IO.Path.DirectorySeparatorChar
                     End If
                 End If
 
@@ -70,6 +71,7 @@ Public Class Form1
                             My.Computer.FileSystem.MoveFile(movingfile, txtPath.Text & IO.Path.DirectorySeparatorChar & movedir)
                         Next
                         txtOutput.AppendText(vbCrLf & Chr(9) & filename & " Was Moved.")
+                        folderpath = txtPath.Text & IO.Path.DirectorySeparatorChar
                     End If
                 End If
 
@@ -327,7 +329,7 @@ Public Class Form1
     End Sub
 
 
-    Sub check_cue_names(ByVal cue_filename As String, ByVal cue_folder As String)
+    Sub check_cue_names(ByRef cue_filename As String, ByVal cue_folder As String)
         If InStr(cue_folder, "dummy_cues") Then Exit Sub
         Debug.Print(cue_filename)
         Application.DoEvents()
@@ -341,6 +343,7 @@ Public Class Form1
             txtOutput.AppendText(vbCrLf & Chr(9) & Chr(9) & "Cue File " & cue_filename & " needs renamed to " & short_folder & ".cue")
             If chkFicCuesNames.Checked Then
                 My.Computer.FileSystem.RenameFile(cue_folder & cue_filename, short_folder & ".cue")
+                cue_filename = short_folder & ".cue"
                 txtOutput.AppendText(vbCrLf & Chr(9) & Chr(9) & "Renamed..")
             End If
         End If

@@ -29,15 +29,20 @@ Public Class ScanTests
             ui.Write("Foo.cue", FormHarness.Cue("Foo.bin", "Foo (Track 2).bin"))
             ui.Write("Foo.bin")
             ui.Write("Foo (Track 2).bin")
-            ui.Tick("chkMoveFiles")
+            ui.Write("Foobar.cue", FormHarness.Cue("Foobar.bin"))
+            ui.Write("Foobar.bin")
+            ui.Tick("chkMoveFiles", "chkBinsExist", "chkCueReferenceFolderBins")
 
             Assert.Contains("Foo.cue needs to be moved to folder.", ui.Scan())
-            Assert.Equal({"Foo (Track 2).bin", "Foo.bin", "Foo.cue"}, ui.Files())
+            Assert.Equal({"Foo (Track 2).bin", "Foo.bin", "Foo.cue", "Foobar.bin", "Foobar.cue"}, ui.Files())
 
             ui.Tick("chkFixMoveFiles")
-            Assert.Contains("Foo.cue Was Moved.", ui.Scan())
+            Dim output = ui.Scan()
+            Assert.Contains("Foo.cue Was Moved.", output)
+            Assert.Contains("Finished Scan", output)
             Assert.Empty(ui.Files())
             Assert.Equal({"Foo (Track 2).bin", "Foo.bin", "Foo.cue"}, ui.Files("Foo"))
+            Assert.Equal({"Foobar.bin", "Foobar.cue"}, ui.Files("Foobar"))
         End Using
     End Sub
 
@@ -47,11 +52,12 @@ Public Class ScanTests
             ui.Write("Foo/Foo.cue", FormHarness.Cue("Foo.bin"))
             ui.Write("Foo/Foo.bin")
             ui.Write("dummy_cues/Bar.cue", "dummy_cue")
-            ui.Tick("chkMoveFiles", "chkFixMoveFiles")
+            ui.Tick("chkMoveFiles", "chkFixMoveFiles", "chkCueReferenceFolderBins")
             CType(ui.Find("cmbMoveFiles"), ComboBox).SelectedIndex = 1
 
             Dim output = ui.Scan()
             Assert.Contains("Foo.cue needs to be moved to root.", output)
+            Assert.Contains("Finished Scan", output)
             Assert.DoesNotContain("Bar.cue", output)
             Assert.Equal({"Foo.bin", "Foo.cue"}, ui.Files())
             Assert.Empty(ui.Files("Foo"))
@@ -78,9 +84,11 @@ Public Class ScanTests
     Public Sub Cue_names_are_renamed_to_the_folder_name()
         Using ui As New FormHarness()
             ui.Write("Foo/bar.cue", FormHarness.Cue("Foo.bin"))
-            ui.Tick("chkCueNames", "chkFicCuesNames")
+            ui.Tick("chkCueNames", "chkFicCuesNames", "chkCueReferenceFolderBins")
 
-            Assert.Contains("Cue File bar.cue needs renamed to Foo.cue", ui.Scan())
+            Dim output = ui.Scan()
+            Assert.Contains("Cue File bar.cue needs renamed to Foo.cue", output)
+            Assert.Contains("Cue file contains bins in folder: " & IO.Path.Combine(ui.Root, "Foo", "Foo.cue"), output)
             Assert.Equal({"Foo.cue"}, ui.Files("Foo"))
         End Using
     End Sub

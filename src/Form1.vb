@@ -403,11 +403,12 @@ Public Class Form1
         If found_track_1 = False Then txtOutput.AppendText(vbCrLf & Chr(9) & Chr(9) & "non-track bin was not found.")
 
         Dim track_ctr As Int32 = 0
-        Dim track_search As Int32 = 1
-        If binfiles.Count > 1 Then
-            ' Every remaining bin must carry a track number, counting up from 1 without gaps. The
-            ' first missing number stops the whole cue from being written.
-            Do Until track_ctr = binfiles.Count - 1
+        Dim track_search As Int32 = cues_in_order.Count + 1
+        If binfiles.Count > cues_in_order.Count Then
+            ' Every remaining bin must carry a track number, counting up without gaps from 2 after
+            ' a non-track bin, or from 1 when there is none. The first missing number stops the
+            ' whole cue from being written.
+            Do Until cues_in_order.Count = binfiles.Count
                 found_track_1 = False
 
                 For ctr = 0 To binfiles.Count - 1
@@ -437,18 +438,18 @@ Public Class Form1
         mynewcue = My.Computer.FileSystem.OpenTextFileWriter(foldername & IO.Path.DirectorySeparatorChar & shortfoldername & ".cue", False)
         For ctr = 0 To cues_in_order.Count - 1
             Debug.Print(cues_in_order.Item(ctr))
-            ' The bin name is written without quotes. The readers here strip quotes and the
-            ' FILE/BINARY keywords, so they read it back either way.
-            mynewcue.WriteLine("FILE " & cues_in_order.Item(ctr).Replace(foldername & IO.Path.DirectorySeparatorChar, "") & " BINARY")
+            ' The bin name is written in quotes, as names with spaces need. The readers here strip
+            ' quotes and the FILE/BINARY keywords.
+            mynewcue.WriteLine("FILE " & Chr(34) & cues_in_order.Item(ctr).Replace(foldername & IO.Path.DirectorySeparatorChar, "") & Chr(34) & " BINARY")
             If ctr = 0 Then
                 mynewcue.WriteLine("  TRACK 01 MODE2/2352")
-                mynewcue.WriteLine("    Index 1 00: 00:00")
+                mynewcue.WriteLine("    INDEX 01 00:00:00")
             Else
                 ' Tracks after the first are written as audio with two index lines. String.Format
                 ' pads the number, so ctr + 1 = 2 gives "02".
                 mynewcue.WriteLine("  TRACK " & String.Format("{0:00}", ctr + 1) & " AUDIO")
-                mynewcue.WriteLine("    Index 0 00: 00:00")
-                mynewcue.WriteLine("    Index 1 00: 02:00")
+                mynewcue.WriteLine("    INDEX 00 00:00:00")
+                mynewcue.WriteLine("    INDEX 01 00:02:00")
             End If
         Next
         mynewcue.Close()

@@ -124,18 +124,23 @@ Public Class ScanTests
     Public Sub Missing_cues_are_written_in_playstation_format_when_tracks_have_no_gap()
         Using ui As New FormHarness()
             ui.Write("Game/Game.bin")
-            ui.Write("Game/Game (Track 1).bin")
+            ui.Write("Game/Game (Track 2).bin")
+            ui.Write("Tracks/Tracks (Track 2).bin")
+            ui.Write("Tracks/Tracks (Track 1).bin")
             ui.Write("Gap/Gap.bin")
-            ui.Write("Gap/Gap (Track 2).bin")
+            ui.Write("Gap/Gap (Track 3).bin")
             ui.Write("Other/Other.cue", FormHarness.Cue("Other.bin"))
             ui.Tick("chkCuesExist", "chkFixCuesExist")
 
             Dim output = ui.Scan()
             Assert.Contains("2 Bin Files exist in " & IO.Path.Combine(ui.Root, "Game") & ", But no .cue exists..", output)
-            Dim lines = IO.File.ReadAllLines(IO.Path.Combine(ui.Root, "Game", "Game.cue"))
-            Assert.Equal({"FILE Game.bin BINARY", "FILE Game (Track 1).bin BINARY"}, lines.Where(Function(l) l.StartsWith("FILE")).ToArray())
-            Assert.Contains("Could not find Track 1. cannot write cue.", output)
-            Assert.Equal({"Gap (Track 2).bin", "Gap.bin"}, ui.Files("Gap"))
+            Assert.Equal({"FILE ""Game.bin"" BINARY", "  TRACK 01 MODE2/2352", "    INDEX 01 00:00:00",
+                          "FILE ""Game (Track 2).bin"" BINARY", "  TRACK 02 AUDIO", "    INDEX 00 00:00:00", "    INDEX 01 00:02:00"},
+                         IO.File.ReadAllLines(IO.Path.Combine(ui.Root, "Game", "Game.cue")))
+            Assert.Equal({"FILE ""Tracks (Track 1).bin"" BINARY", "FILE ""Tracks (Track 2).bin"" BINARY"},
+                         IO.File.ReadAllLines(IO.Path.Combine(ui.Root, "Tracks", "Tracks.cue")).Where(Function(l) l.StartsWith("FILE")))
+            Assert.Contains("Could not find Track 2. cannot write cue.", output)
+            Assert.Equal({"Gap (Track 3).bin", "Gap.bin"}, ui.Files("Gap"))
             Assert.DoesNotContain("Other", output)
         End Using
     End Sub

@@ -583,6 +583,7 @@ Public Class Form1
                                     'replacer
                                     replacement_from_list.Add(bin_name)
                                     replacement_to_list.Add(ctr_filename)
+                                    referenced_bin_list.Add(test_folder_name & ctr_filename)
                                     ctr_replacement = ctr_replacement + 1
                                     txtOutput.AppendText(vbCrLf & Chr(9) & Chr(9) & "Probable Match: " & ctr_filename)
                                 Case Is > 1
@@ -627,6 +628,7 @@ Public Class Form1
                                     'replacer
                                     replacement_from_list.Add(bin_name)
                                     replacement_to_list.Add(ctr_filename)
+                                    referenced_bin_list.Add(test_folder_name & ctr_filename)
                                     ctr_replacement = ctr_replacement + 1
                                     txtOutput.AppendText(vbCrLf & Chr(9) & Chr(9) & "Probable Match: " & ctr_filename)
                                 Case Is > 1

@@ -105,9 +105,10 @@ Public Class ScanTests
             ui.Write("Two/Two.cue", twoCandidates)
             ui.Write("Two/a.bin")
             ui.Write("Two/b.bin")
-            ui.Tick("chkCueReferenceFolderBins", "chkFixCueReferenceFolderBins")
+            ui.Tick("chkCueReferenceFolderBins", "chkFixCueReferenceFolderBins", "chkUnreferencedBins")
 
             Dim output = ui.Scan()
+            Assert.Contains("2 unreferenced Bin files.", output)
             Assert.Contains("Case Mismatch on: " & IO.Path.Combine(ui.Root, "Case", "case.bin"), output)
             Assert.Equal({"Case.bin", "Case.cue"}, ui.Files("Case"))
             Assert.Contains("Probable Match: Track (Track 02).bin", output)

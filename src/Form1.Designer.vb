@@ -38,7 +38,7 @@ Partial Class Form1
         Me.chkCuesExist = New System.Windows.Forms.CheckBox()
         Me.chkBinsExist = New System.Windows.Forms.CheckBox()
         Me.chkFixBinNames = New System.Windows.Forms.CheckBox()
-        Me.chkFicCuesNames = New System.Windows.Forms.CheckBox()
+        Me.chkFixCueNames = New System.Windows.Forms.CheckBox()
         Me.chkFixCueReferenceFolderBins = New System.Windows.Forms.CheckBox()
         Me.chkFixCuesExist = New System.Windows.Forms.CheckBox()
         Me.chkMoveFiles = New System.Windows.Forms.CheckBox()
@@ -184,16 +184,16 @@ Partial Class Form1
         Me.chkFixBinNames.Text = "Fix"
         Me.chkFixBinNames.UseVisualStyleBackColor = True
         '
-        'chkFicCuesNames
+        'chkFixCueNames
         '
-        Me.chkFicCuesNames.AutoSize = True
-        Me.chkFicCuesNames.Enabled = False
-        Me.chkFicCuesNames.Location = New System.Drawing.Point(638, 129)
-        Me.chkFicCuesNames.Name = "chkFicCuesNames"
-        Me.chkFicCuesNames.Size = New System.Drawing.Size(39, 17)
-        Me.chkFicCuesNames.TabIndex = 9
-        Me.chkFicCuesNames.Text = "Fix"
-        Me.chkFicCuesNames.UseVisualStyleBackColor = True
+        Me.chkFixCueNames.AutoSize = True
+        Me.chkFixCueNames.Enabled = False
+        Me.chkFixCueNames.Location = New System.Drawing.Point(638, 129)
+        Me.chkFixCueNames.Name = "chkFixCueNames"
+        Me.chkFixCueNames.Size = New System.Drawing.Size(39, 17)
+        Me.chkFixCueNames.TabIndex = 9
+        Me.chkFixCueNames.Text = "Fix"
+        Me.chkFixCueNames.UseVisualStyleBackColor = True
         '
         'chkFixCueReferenceFolderBins
         '
@@ -302,7 +302,7 @@ Partial Class Form1
         Me.Controls.Add(Me.chkMoveFiles)
         Me.Controls.Add(Me.chkFixCuesExist)
         Me.Controls.Add(Me.chkFixCueReferenceFolderBins)
-        Me.Controls.Add(Me.chkFicCuesNames)
+        Me.Controls.Add(Me.chkFixCueNames)
         Me.Controls.Add(Me.chkFixBinNames)
         Me.Controls.Add(Me.chkBinsExist)
         Me.Controls.Add(Me.chkCuesExist)
@@ -340,7 +340,7 @@ Partial Class Form1
     Friend WithEvents chkCuesExist As CheckBox
     Friend WithEvents chkBinsExist As CheckBox
     Friend WithEvents chkFixBinNames As CheckBox
-    Friend WithEvents chkFicCuesNames As CheckBox
+    Friend WithEvents chkFixCueNames As CheckBox
     Friend WithEvents chkFixCueReferenceFolderBins As CheckBox
     Friend WithEvents chkFixCuesExist As CheckBox
     Friend WithEvents chkMoveFiles As CheckBox

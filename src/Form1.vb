@@ -341,7 +341,7 @@ Public Class Form1
         If cue_filename <> short_folder & ".cue" Then
             txtOutput.AppendText(vbCrLf & Chr(9) & "Cues Match Folder: " & cue_folder)
             txtOutput.AppendText(vbCrLf & Chr(9) & Chr(9) & "Cue File " & cue_filename & " needs renamed to " & short_folder & ".cue")
-            If chkFicCuesNames.Checked Then
+            If chkFixCueNames.Checked Then
                 My.Computer.FileSystem.RenameFile(cue_folder & cue_filename, short_folder & ".cue")
                 cue_filename = short_folder & ".cue"
                 txtOutput.AppendText(vbCrLf & Chr(9) & Chr(9) & "Renamed..")
@@ -710,7 +710,7 @@ Public Class Form1
     End Sub
 
     Private Sub chkCueNames_CheckedChanged(sender As Object, e As EventArgs) Handles chkCueNames.CheckedChanged
-        chkFicCuesNames.Enabled = chkCueNames.Checked
+        chkFixCueNames.Enabled = chkCueNames.Checked
     End Sub
 
     Private Sub chkBinsExist_CheckedChanged(sender As Object, e As EventArgs) Handles chkBinsExist.CheckedChanged
@@ -724,7 +724,7 @@ Public Class Form1
         If cmbCueFiles.SelectedIndex = -1 Then cmbCueFiles.SelectedIndex = 0
     End Sub
 
-    Private Sub chkCueBinReference_CheckedChanged(sender As Object, e As EventArgs) Handles chkCueReferenceFolderBins.CheckedChanged
+    Private Sub chkCueReferenceFolderBins_CheckedChanged(sender As Object, e As EventArgs) Handles chkCueReferenceFolderBins.CheckedChanged
         chkFixCueReferenceFolderBins.Enabled = chkCueReferenceFolderBins.Checked
     End Sub
 End Class

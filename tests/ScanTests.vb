@@ -84,7 +84,7 @@ Public Class ScanTests
     Public Sub Cue_names_are_renamed_to_the_folder_name()
         Using ui As New FormHarness()
             ui.Write("Foo/bar.cue", FormHarness.Cue("Foo.bin"))
-            ui.Tick("chkCueNames", "chkFicCuesNames", "chkCueReferenceFolderBins")
+            ui.Tick("chkCueNames", "chkFixCueNames", "chkCueReferenceFolderBins")
 
             Dim output = ui.Scan()
             Assert.Contains("Cue File bar.cue needs renamed to Foo.cue", output)

@@ -4,7 +4,7 @@ Public Class StartTests
         Using ui As New FormHarness()
             Assert.False(ui.Find("cmdScan").Enabled)
             Dim fixes = {({"chkMoveFiles", "chkFixMoveFiles"}), ({"chkCuesExist", "chkFixCuesExist"}), ({"chkBinNames", "chkFixBinNames"}),
-                         ({"chkCueNames", "chkFicCuesNames"}), ({"chkCueReferenceFolderBins", "chkFixCueReferenceFolderBins"})}
+                         ({"chkCueNames", "chkFixCueNames"}), ({"chkCueReferenceFolderBins", "chkFixCueReferenceFolderBins"})}
             For Each pair In fixes
                 Assert.False(ui.Find(pair(1)).Enabled)
                 ui.Tick(pair(0))

@@ -61,14 +61,14 @@ Public Class Form1
                     txtOutput.AppendText(vbCrLf & Chr(9) & filename & " needs to be moved to root.")
                     moveCTR = moveCTR + 1
                     If chkFixMoveFiles.Checked Then
-                        Dim movedir As String = ""
+                        Dim moving_filename As String = ""
                         Dim movingfile As String
                         ' Every file at the top level of the cue's folder moves to the root, not
                         ' only cues and bins. The folder itself is left in place.
                         For Each movingfile In My.Computer.FileSystem.GetFiles(folderpath)
-                            movedir = Split(movingfile, IO.Path.DirectorySeparatorChar)(Split(movingfile, IO.Path.DirectorySeparatorChar).Count - 1)
-                            Debug.Print("moving_filename = " & movedir & "  to:" & txtPath.Text & "\" & movedir)
-                            My.Computer.FileSystem.MoveFile(movingfile, txtPath.Text & IO.Path.DirectorySeparatorChar & movedir)
+                            moving_filename = Split(movingfile, IO.Path.DirectorySeparatorChar)(Split(movingfile, IO.Path.DirectorySeparatorChar).Count - 1)
+                            Debug.Print("moving_filename = " & moving_filename & "  to:" & txtPath.Text & "\" & moving_filename)
+                            My.Computer.FileSystem.MoveFile(movingfile, txtPath.Text & IO.Path.DirectorySeparatorChar & moving_filename)
                         Next
                         txtOutput.AppendText(vbCrLf & Chr(9) & filename & " Was Moved.")
                         folderpath = txtPath.Text & IO.Path.DirectorySeparatorChar
@@ -123,10 +123,10 @@ Public Class Form1
 
 
         For Each foundfile In folderfilelist
-            Dim folderfile As String()
-            folderfile = Split(foundfile, IO.Path.DirectorySeparatorChar)
+            Dim folderfilebits As String()
+            folderfilebits = Split(foundfile, IO.Path.DirectorySeparatorChar)
             Dim filename As String
-            filename = folderfile(folderfile.Count - 1)
+            filename = folderfilebits(folderfilebits.Count - 1)
             Debug.Print("filename = " & filename)
             Dim folderpath As String
             ' folderpath keeps its trailing "\". For example, "C:\Games\Foo\Foo.cue" gives
@@ -214,11 +214,11 @@ Public Class Form1
             Next
         End If
         Dim bin_not_referenced_ctr As Int32 = 0
-        Dim bincount As IReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(txtPath.Text, FileIO.SearchOption.SearchAllSubDirectories, "*.bin")
+        Dim binfiles As IReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(txtPath.Text, FileIO.SearchOption.SearchAllSubDirectories, "*.bin")
         Dim sfn As String
         sfn = ""
         referenced_bin_list.Add("3n test\3n test.bin")
-        For Each foundfile In bincount
+        For Each foundfile In binfiles
             sfn = foundfile.Replace(txtPath.Text & IO.Path.DirectorySeparatorChar, "")
             Debug.Print("short:" & sfn)
 
@@ -677,9 +677,9 @@ Public Class Form1
             line_input = mycue.ReadLine()
             ' Each pair replaces every occurrence in the line, applied in list order. A later pair
             ' can therefore match text produced by an earlier one.
-            For [let] = 0 To wrong_name.Count - 1
-                If InStr(line_input, wrong_name([let])) Then
-                    line_input = line_input.Replace(wrong_name([let]), correct_name([let]))
+            For ctr = 0 To wrong_name.Count - 1
+                If InStr(line_input, wrong_name(ctr)) Then
+                    line_input = line_input.Replace(wrong_name(ctr), correct_name(ctr))
                 End If
             Next
             cue_output.Add(line_input)

@@ -10,7 +10,7 @@ Public Class Form1
     Public referenced_bin_list As New List(Of String)
     Private Sub cmdBrowse_Click(sender As Object, e As EventArgs) Handles cmdBrowse.Click
 
-        Dim res As DialogResult = FolderBrowserDialog1.ShowDialog()
+        FolderBrowserDialog1.ShowDialog()
         If Not FolderBrowserDialog1.SelectedPath = "" Then
             cmdScan.Enabled = True
             txtPath.Text = FolderBrowserDialog1.SelectedPath
@@ -165,7 +165,6 @@ Public Class Form1
         Dim line_input As String = ""
         Dim bin_name As String = ""
         Dim folder_path As String = ""
-        Dim folderfile As String = ""
         ' When the folder check ran during this scan, referenced_bin_list already holds the folder
         ' references. They are rebuilt here only when that check was off, and the same applies to
         ' root cues below.
@@ -333,8 +332,6 @@ Public Class Form1
         If InStr(cue_folder, "dummy_cues") Then Exit Sub
         Debug.Print(cue_filename)
         Application.DoEvents()
-        Dim bad_case As Int32 = 0
-        Dim errors As Int32 = 0
         Dim folderfilebits As String() = Split(cue_folder, IO.Path.DirectorySeparatorChar)
         Dim short_folder As String = folderfilebits(folderfilebits.Count - 2)
         Debug.Print("short folder = " & short_folder)
@@ -402,7 +399,6 @@ Public Class Form1
         Next
         If found_track_1 = False Then txtOutput.AppendText(vbCrLf & Chr(9) & Chr(9) & "non-track bin was not found.")
 
-        Dim track_ctr As Int32 = 0
         Dim track_search As Int32 = cues_in_order.Count + 1
         If binfiles.Count > cues_in_order.Count Then
             ' Every remaining bin must carry a track number, counting up without gaps from 2 after
@@ -415,7 +411,6 @@ Public Class Form1
                     ' InStr returns positions, and Or combines them bitwise, so the result is
                     ' nonzero whenever either form is found.
                     If InStr(binfiles(ctr), "(Track " & track_search & ")") Or InStr(binfiles(ctr), "(Track 0" & track_search & ")") Then
-                        track_ctr = track_ctr + 1
                         found_track_1 = True
                         track_search = track_search + 1
                         cues_in_order.Add(binfiles(ctr))
@@ -503,7 +498,6 @@ Public Class Form1
         Dim replacement_to_list As New List(Of String)
         Dim bin_case_found As Boolean = False
         Dim test_folder_name As String = ""
-        Dim short_filename As String = ""
         ' The bin list is read once, before any rename in this method, and is not refreshed
         ' afterwards.
         Dim binfiles As IReadOnlyCollection(Of String) = My.Computer.FileSystem.GetFiles(cue_folder, FileIO.SearchOption.SearchTopLevelOnly, "*.bin")
